@@ -26,6 +26,9 @@ Partial Public Class Form1
 
     Dim m_pngAllow As Bitmap
     Dim m_pngShadow As Bitmap
+    Dim m_customProperty As New MpgCustom.TextObject
+    Dim m_pxAry As New List(Of Point)
+    Dim m_llAry As New List(Of PointLL)
 
 
     Dim Listview1_SelectIndex() As Integer
@@ -274,6 +277,47 @@ Partial Public Class Form1
             End If
 
         End If
+    End Sub
+
+    ' The end of a drag of the rectangle centres the main map on the rectangle's new centre.
+    Private Sub MpgMap2_MouseUp(sender As Object, e As MouseEventArgs) Handles MpgMap2.MouseUp
+        If Map2Rect_Drag Then
+            Map2Rect_Drag = False
+            Dim c = MpgMap2.Convert(New Point() {New Point(e.X - Mpg2_OffsetX + RectPx_W \ 2, e.Y - Mpg2_OffsetY + RectPx_H \ 2)})
+            MpgMap1.MapCenter = c(0)
+            MpgMap1.RePaint()
+            MpgMap2.SetMapCenter(c(0))
+            MpgMap2.RePaint()
+            MapScaleButtonChg()
+        End If
+    End Sub
+
+    ' The overview map shows the main map's visible area as a rectangle, following the cursor
+    ' while it is dragged; Map2_RectG keeps its corners for MpgMap2_MouseDown.
+    Private Sub MpgMap2_Paint(sender As Object, e As PaintEventArgs) Handles MpgMap2.Paint
+        ' Pixels to map units on the overview, from three converted points.
+        Dim p = MpgMap2.Convert(New Point() {New Point(0, 0), New Point(100, 0), New Point(0, 100)})
+        Dim ax As Double = (p(1).X - p(0).X) / 100, ay As Double = (p(1).Y - p(0).Y) / 100
+        Dim bx As Double = (p(2).X - p(0).X) / 100, by As Double = (p(2).Y - p(0).Y) / 100
+        Dim det As Double = ax * by - bx * ay
+        If det = 0 Then Exit Sub
+        Dim ll As PointLL = MpgMap1.GetMapCenter()
+        Dim dx As Double = ll.X - p(0).X, dy As Double = ll.Y - p(0).Y
+        Mpg2_RectPointX = CInt((dx * by - bx * dy) / det)
+        Mpg2_RectPointY = CInt((ax * dy - dx * ay) / det)
+        RectPx_W = Math.Max(4, CInt(MpgMap1.Width * MpgMap1.MapScale / MpgMap2.MapScale))
+        RectPx_H = Math.Max(4, CInt(MpgMap1.Height * MpgMap1.MapScale / MpgMap2.MapScale))
+        Dim x As Integer = Mpg2_RectPointX - RectPx_W \ 2, y As Integer = Mpg2_RectPointY - RectPx_H \ 2
+        If Map2Rect_Drag Then
+            Dim cur As Point = MpgMap2.PointToClient(System.Windows.Forms.Cursor.Position)
+            x = cur.X - Mpg2_OffsetX
+            y = cur.Y - Mpg2_OffsetY
+        Else
+            Map2_RectG = New Point() {New Point(x, y), New Point(x + RectPx_W, y), New Point(x + RectPx_W, y + RectPx_H), New Point(x, y + RectPx_H)}
+        End If
+        Using pen As New Pen(Color.Red, 2)
+            e.Graphics.DrawRectangle(pen, x, y, RectPx_W, RectPx_H)
+        End Using
     End Sub
 
     Private Sub ToolStripButton1_Click(sender As Object, e As EventArgs) Handles ToolStripButton1.Click

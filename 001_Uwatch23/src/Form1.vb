@@ -113,6 +113,10 @@ Partial Public Class Form1
         ToolStripButton3.BackColor = Color.Transparent
         ToolStripButton4.BackColor = Color.Transparent
         ToolStripButton5.BackColor = Color.Transparent
+        ' The 16 group labels after "受信中：" on the tool strip; ListView_Ini names and shows them.
+        ToolStrip_Gname = New ToolStripLabel() {ToolStripLabel4, ToolStripLabel5, ToolStripLabel6, ToolStripLabel7,
+            ToolStripLabel8, ToolStripLabel9, ToolStripLabel10, ToolStripLabel11, ToolStripLabel12, ToolStripLabel13,
+            ToolStripLabel14, ToolStripLabel15, ToolStripLabel16, ToolStripLabel17, ToolStripLabel18, ToolStripLabel19}
         Me.Text = My.Application.Info.Title & " " & My.Settings.ApplicationTitle & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor _
  & " -" & My.Settings.CompanyName
 
@@ -229,7 +233,7 @@ Partial Public Class Form1
         splashScreen.SetMessage("設定情報のチェック")
 
         If My.Settings.BaseMarker_Lat <> 0 Then
-            MpgMap1.UserMarkerPosition = New Point(My.Settings.BaseMarker_Lat, My.Settings.BaseMarker_Lon)
+            MpgMap1.UserMarkerPosition = New Point(My.Settings.BaseMarker_Lon, My.Settings.BaseMarker_Lat)
 
             Me.St_ToolStripMenuItem2.Enabled = True
             If My.Settings.BaseMarker_Flg = True Then
@@ -283,7 +287,7 @@ Partial Public Class Form1
         h = FlowLayoutPanel2.VerticalScroll.Maximum - SplitContainer5.Height
 
         FlowLayoutPanel2.AutoScrollPosition = New Point(0, h - (MapScale_Index * 40))
-        OBTENEX_ServerIP = My.Settings.DNS_SvrIP
+        JRS_ServerIP = My.Settings.DNS_SvrIP
         RadioButton2.Checked = True
         Button1.Enabled = False
         ToolStripButton3.Checked = True
