@@ -7,6 +7,23 @@ namespace Mamt
 	/// </summary>
 	public class ResultsKey
 	{
+		private bool m_abort = false;
+
+		/// <summary>
+		/// 中止したかを示す値
+		/// </summary>
+		public bool Abort
+		{
+			get
+			{
+				return m_abort;
+			}
+			set
+			{
+				m_abort = value;
+			}
+		}
+
 		/// <summary> 
         /// 検索結果
 		/// </summary>
