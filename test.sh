@@ -14,8 +14,9 @@ for dll in 001_Uwatch23/tests/bin/Debug/net48/Uwatch23.Tests.dll 002_Mamt/tests/
     dir=$(dirname "$dll")
     # The runner is copied beside the tests so that Application.StartupPath is the test folder.
     cp -n "$runner"/* "$dir"/
-    out=$(cd "$dir" && timeout 900 mono xunit.console.exe "$(basename "$dll")" -noshadow -parallel none 2>&1)
+    out=$(cd "$dir" && timeout 900 mono xunit.console.exe "$(basename "$dll")" -noshadow -noappdomain -parallel none 2>&1)
     echo "$out"
+    # The summary decides: Mono may crash in WinForms finalizers after the run has ended.
     sum=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)
     if [ -z "$sum" ]; then failed=$((failed + 1)); continue; fi
     t=$(echo "$sum" | sed -E 's/.*Total: ([0-9]+).*/\1/'); e=$(echo "$sum" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
