@@ -94,8 +94,8 @@ Partial Public Class Form1
             End Select
 
             ' The tooltip appears 20 px to the right of the cursor and stays up to 60 seconds.
-            ToolTip2.Show(msg, MpgMap1, point(0).X + 20, point(0).Y, 60000)
             ToolTip2.Active = True
+            ToolTip2.Show(msg, MpgMap1, point(0).X + 20, point(0).Y, 60000)
 
 
             ' Stopping before starting restarts the 500 ms countdown on every new hit.

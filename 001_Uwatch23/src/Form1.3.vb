@@ -22,7 +22,7 @@ Partial Public Class Form1
     Friend WithEvents ListView2 As System.Windows.Forms.ListView
     Friend WithEvents Button5 As System.Windows.Forms.Button
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
-    Private ToolTip1 As System.Windows.Forms.ToolTip
+    Private ToolTip1 As New System.Windows.Forms.ToolTip
 
     '選択項目記録
     Dim LastSetGroup As Integer

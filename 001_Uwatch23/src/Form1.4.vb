@@ -355,10 +355,12 @@ Partial Public Class Form1
                     For i As Integer = 0 To STAT.Foma_STAT.Length - 1
                         If mList.Text = STAT.Foma_STAT(i).Car_No Then
                             If STAT.Foma_STAT(i).TCP_State = "ESTABLISHED" Then
+                                Form2.Send_GPSrequestCMD(STAT.Foma_STAT(i).Serial_Number1, STAT.Foma_STAT(i).Serial_Number2, False)
                             End If
                             Exit For
                         ElseIf mList.Text = "(" & STAT.Foma_STAT(i).Serial_Number1.ToString & "-" & STAT.Foma_STAT(i).Serial_Number2.ToString & ")" Then
                             If STAT.Foma_STAT(i).TCP_State = "ESTABLISHED" Then
+                                Form2.Send_GPSrequestCMD(STAT.Foma_STAT(i).Serial_Number1, STAT.Foma_STAT(i).Serial_Number2, False)
                             End If
                         End If
                     Next

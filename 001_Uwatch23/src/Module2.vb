@@ -175,9 +175,9 @@ Module Module2
                 ' mdbの作成
                 Dim guid As New Guid("00000602-0000-0010-8000-00AA006D2EA4")
                 Dim Catalog As ADOX.Catalog
-                ' The ADOX objects are created by CLSID and cast. If the class is not registered,
+                ' The ADOX objects are created by ProgID and cast. If the class is not registered,
                 ' this throws and the record goes to the retry queue.
-                Catalog = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Catalog)
+                Catalog = CType(CreateObject("ADOX.Catalog"), ADOX.Catalog)
 
                 ' Engine Type=5 makes a Jet 4.0 format file.
                 Catalog.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb;Jet OLEDB:Engine Type=5")
@@ -185,7 +185,7 @@ Module Module2
                 ' フィールドの追加(テーブル作成)
                 Dim Columns1 As ADOX.Column
                 guid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-                Columns1 = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Column)
+                Columns1 = CType(CreateObject("ADOX.Column"), ADOX.Column)
 
                 Columns1.Name = "No"
                 Columns1.Type = ADOX.DataTypeEnum.adInteger
@@ -197,7 +197,7 @@ Module Module2
                 'テーブル作成
                 Dim Table As ADOX.Table '新しいテーブル
                 guid = New Guid("00000609-0000-0010-8000-00AA006D2EA4")
-                Table = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Table)
+                Table = CType(CreateObject("ADOX.Table"), ADOX.Table)
 
                 With Table
                     .Name = "移動局情報"
@@ -324,14 +324,14 @@ Module Module2
                     ' mdbの作成
                     Dim guid As New Guid("00000602-0000-0010-8000-00AA006D2EA4")
                     Dim Catalog As ADOX.Catalog
-                    Catalog = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Catalog)
+                    Catalog = CType(CreateObject("ADOX.Catalog"), ADOX.Catalog)
 
                     Catalog.Create("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb;Jet OLEDB:Engine Type=5")
 
                     ' フィールドの追加(テーブル作成)
                     Dim Columns1 As ADOX.Column
                     guid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-                    Columns1 = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Column)
+                    Columns1 = CType(CreateObject("ADOX.Column"), ADOX.Column)
 
                     Columns1.Name = "No"
                     Columns1.Type = ADOX.DataTypeEnum.adInteger
@@ -341,7 +341,7 @@ Module Module2
                     'テーブル作成
                     Dim Table As ADOX.Table '新しいテーブル
                     guid = New Guid("00000609-0000-0010-8000-00AA006D2EA4")
-                    Table = CType(Activator.CreateInstance(System.Type.GetTypeFromCLSID(guid)), ADOX.Table)
+                    Table = CType(CreateObject("ADOX.Table"), ADOX.Table)
 
                     With Table
                         .Name = "移動局情報"
@@ -843,8 +843,8 @@ Module Module2
         DBF_Name = X + Form1.DateTimePicker2.Value.Month.ToString("00") + Form1.DateTimePicker2.Value.Day.ToString("00")
         Dim i As Integer
         Dim CarNam As String = ""
-        ' CarNam stays empty when Car_No is not in Welreren.CarList.
-        For Each Car As GroUpClass.Car In Welreren.CarList
+        ' CarNam stays empty when Car_No is not in Sinet.CarList.
+        For Each Car As GroUpClass.Car In Sinet.CarList
             If Car.Car_No = Car_No Then
                 CarNam = Car.Name
                 Exit For

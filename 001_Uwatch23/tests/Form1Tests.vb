@@ -207,6 +207,7 @@ Public Class Form1Tests
                    Assert.Equal(100000, Settings.SET_Map_Scale)
                    Settings.Reload()
                    Assert.Equal(100000, Settings.SET_Map_Scale)
+                   Assert.Equal("test.xml", Settings.GroupFileName)
                    Form1_Loaded = False ' as in a new process
                    Dim g = Ui.Main()
                    Assert.NotSame(f, g)

@@ -8,11 +8,16 @@ Imports System.Threading
 ''' </summary>
 Public Module Ui
     Private host As Control
+    Private pending As Exception
     Private ReadOnly gate As New Object
 
     Private Sub StartThread()
+        ' Each run starts from the default settings, as on a new machine.
+        IO.File.Delete(Configuration.ConfigurationManager.OpenExeConfiguration(Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal).FilePath)
         Dim ready As New ManualResetEvent(False)
         Dim t As New Thread(Sub()
+                                ' An exception in an event handler fails the test instead of opening a dialog.
+                                AddHandler Application.ThreadException, Sub(s, e) pending = e.Exception
                                 host = New Control()
                                 host.CreateControl()
                                 Dim h = host.Handle
@@ -32,7 +37,9 @@ Public Module Ui
         End SyncLock
         host.Invoke(New Action(Sub()
                                    Try
+                                       pending = Nothing
                                        body()
+                                       If pending IsNot Nothing Then Throw pending
                                    Catch ex As Exception
                                        err = ex
                                    End Try
