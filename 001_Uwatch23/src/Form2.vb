@@ -360,8 +360,9 @@ Public Class Form2
     End Function
 
     Friend Sub GPS_Receive(ByVal Rep As SettingClass.GPS_State)
-        Dim NewCar As Boolean = Car_Index(Rep.Serial_Number1, Rep.Serial_Number2) < 0
+        Dim Count As Integer = If(STAT.Foma_STAT Is Nothing, 0, STAT.Foma_STAT.Length)
         Dim i As Integer = GPS_Update(Rep)
+        Dim NewCar As Boolean = i >= Count
         Dim Car As SettingClass.GPS_State = STAT.Foma_STAT(i)
 
         GPSList_View(i)
