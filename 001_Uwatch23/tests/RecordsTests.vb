@@ -48,9 +48,13 @@ Public Class RecordsTests
     End Function
 
     Private Shared Sub ShowDialog(ByVal F As Form, ByVal WhileShown As Action)
+        ' The dialog closes even when a check fails, so that it doesn't stay open for the next test.
         Dim Shown As EventHandler = Sub(s, e)
-                                        WhileShown()
-                                        F.Close()
+                                        Try
+                                            WhileShown()
+                                        Finally
+                                            F.Close()
+                                        End Try
                                     End Sub
         AddHandler F.Shown, Shown
         Try
