@@ -452,13 +452,15 @@ Public Class Form2
 
     ''' <summary>
     ''' 一覧にある測位済みの車両を MpgMap1 に描く(-1 は全車両の描き直し)。GPS_MapPriorityChk の車両は最後(一番上)に描く。
-    ''' 中央へ移動(CheckBox3)のときは車両 Index の新しい位置を両方の地図の中心にする。
+    ''' 中央へ移動(CheckBox3)のときは、車両 Index が一覧でチェックされた車両なら、その新しい位置を両方の地図の中心にする。
     ''' </summary>
     Public Sub GPS_DataChk(ByVal Index As Integer)
         If History_Disp Then Exit Sub
         Dim Listed As New List(Of String)
+        Dim Checked_Car As String = Nothing
         For Each L As ListViewItem In Form1.ListView1.Items
             Listed.Add(L.Text)
+            If L.Checked Then Checked_Car = L.Text
         Next
         Dim Custom_List As New ArrayList
         Dim Top_Obj As MpgCustom.TextObject = Nothing
@@ -468,7 +470,7 @@ Public Class Form2
                 If STAT.Foma_STAT(i).GPS_OK And Listed.Contains(STAT.Foma_STAT(i).Car_No) Then
                     Dim txt1 As MpgCustom.TextObject = Car_Object(STAT.Foma_STAT(i), i)
                     If STAT.Foma_STAT(i).Car_No = Priority_Car Then Top_Obj = txt1 Else Custom_List.Add(txt1)
-                    If i = Index Then Center_Flg = True
+                    If i = Index And STAT.Foma_STAT(i).Car_No = Checked_Car Then Center_Flg = True
                 End If
             Next
         End If

@@ -153,6 +153,7 @@ Public Class Form2Tests
                    Dim F1 = Ui.Main()
                    F2.StartCAP()
                    Using R As New Radio()
+                       Row("1号車").Checked = True
                        R.Report(101, 20001, 128452450, 503161650, 3500, 1)
                        Assert.Equal("走行中", Row("1号車").SubItems(1).Text)
                        Assert.Equal(Color.Green, Row("1号車").ForeColor)
@@ -161,7 +162,7 @@ Public Class Form2Tests
                        Assert.Equal(Color.LightGreen, ToolStrip_Gname(0).BackColor)
                        Ui.Raise(F2, "Timer_LightOFF_Tick", EventArgs.Empty)
                        Assert.Equal(Color.Transparent, ToolStrip_Gname(0).BackColor)
-                       ' the map is centred on it (中央へ移動) and the tooltip over it shows its data and address
+                       ' the map is centred on the checked vehicle (中央へ移動) and the tooltip over it shows its data and address
                        Dim Pos = MpgTransform.Tky2Jgd.GetInstance("latest").ToTky(New MpgCommon.PointLL(503161650, 128452450))
                        Assert.Equal(Pos, F1.MpgMap1.GetMapCenter())
                        Assert.True(Until(Function() STAT.Foma_STAT(0).AS_jyusho = "東京都千代田区丸の内一丁目"))
@@ -176,6 +177,9 @@ Public Class Form2Tests
                        R.Report(901, 29001, 128440000, 503230000, 0, 0)
                        Assert.Equal("停車", Row("(901-29001)").SubItems(1).Text)
                        Assert.Equal(5, F1.FlowLayoutPanel1.Controls.Count)
+                       ' an unchecked vehicle's report leaves the map where it is
+                       Assert.Equal(Pos, F1.MpgMap1.GetMapCenter())
+                       Assert.Equal(Pos, F1.MpgMap2.GetMapCenter())
                    End Using
                End Sub)
     End Sub
