@@ -435,7 +435,8 @@ Partial Public Class Form1
 
             Dim center As PointLL = New PointLL()
 
-            center = MpgMap1.GetMapCenter
+            ' Home is kept in the vehicles' datum, the one that the home button converts from.
+            center = MpgTransform.Tky2Jgd.GetInstance("latest").ToJgd(MpgMap1.GetMapCenter)
 
             My.Settings.Home_Lat = center.Y
             My.Settings.Home_Lon = center.X
@@ -772,16 +773,16 @@ Partial Public Class Form1
                     ' テキストを描く.
                     e.Graphics.DrawString( _
                         ComboBox2.Items(e.Index).ToString(), _
-                        New Font(ComboBox2.Items(e.Index).ToString(), 12), _
-                        New SolidBrush(Color.Black), _
+                        e.Font, _
+                        Brushes.Black, _
                         e.Bounds.X + Form2.ImageList1.Images(CInt(tagArray(e.Index - 1))).Width, e.Bounds.Y)
                 Else
                     e.Graphics.DrawImage(Form2.ImageList1.Images(5), e.Bounds.X, e.Bounds.Y, 16, 16)
                     ' テキストを描く.
                     e.Graphics.DrawString(
                         ComboBox2.Items(e.Index).ToString(),
-                        New Font(ComboBox2.Items(e.Index).ToString(), 12),
-                        New SolidBrush(Color.Black),
+                        e.Font,
+                        Brushes.Black,
                         e.Bounds.X + Form2.ImageList1.Images(5).Width, e.Bounds.Y)
 
                 End If

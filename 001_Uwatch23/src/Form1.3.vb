@@ -127,8 +127,8 @@ Partial Public Class Form1
 
                 '文字の描画
                 e.Graphics.DrawString(ComboBox1.Items(e.Index).ToString, _
-                    New Font(ComboBox1.Items(e.Index).ToString, 12), _
-                    New System.Drawing.SolidBrush(System.Drawing.Color.Black), e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
+                    e.Font, _
+                    Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
 
             Else
 
@@ -136,8 +136,8 @@ Partial Public Class Form1
 
                 '文字の描画
                 e.Graphics.DrawString(ComboBox1.Items(e.Index).ToString, _
-                    New Font(ComboBox1.Items(e.Index).ToString, 12), _
-                    New System.Drawing.SolidBrush(System.Drawing.Color.Black), e.Bounds.X + Form2.ImageList1.Images.Item(5).Width, e.Bounds.Y)
+                    e.Font, _
+                    Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(5).Width, e.Bounds.Y)
 
             End If
 
@@ -221,8 +221,8 @@ Partial Public Class Form1
 
                     '文字の描画
                     e.Graphics.DrawString(ComboBox3.Items(e.Index).ToString, _
-                        New Font(ComboBox3.Items(e.Index).ToString, 12), _
-                        New System.Drawing.SolidBrush(System.Drawing.Color.Black), e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
+                        e.Font, _
+                        Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
 
                 Else
 
@@ -230,8 +230,8 @@ Partial Public Class Form1
 
                     '文字の描画
                     e.Graphics.DrawString(ComboBox3.Items(e.Index).ToString, _
-                        New Font(ComboBox3.Items(e.Index).ToString, 12), _
-                        New System.Drawing.SolidBrush(System.Drawing.Color.Black), e.Bounds.X + Form2.ImageList1.Images.Item(5).Width, e.Bounds.Y)
+                        e.Font, _
+                        Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(5).Width, e.Bounds.Y)
 
                 End If
 
@@ -367,8 +367,8 @@ Partial Public Class Form1
 
             '文字の描画
             e.Graphics.DrawString(ComboBox4.Items(e.Index).ToString, _
-                New Font(ComboBox4.Items(e.Index).ToString, 12), _
-                New System.Drawing.SolidBrush(System.Drawing.Color.Black), e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index))).Width, e.Bounds.Y)
+                e.Font, _
+                Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index))).Width, e.Bounds.Y)
 
 
             '選択されているか調べて、フォーカスの四角を描く

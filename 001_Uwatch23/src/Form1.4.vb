@@ -128,7 +128,7 @@ Partial Public Class Form1
                     Dim Fstr As String = DataGridView1.SelectedRows(0).Cells(12).Value.ToString
                     History(0).FLG_State = Convert.ToInt32(Fstr, 16)
                 Catch ex As Exception
-
+                    History(0).FLG_State = 0
                 End Try
                 For Each mCar As GroUpClass.Car In Sinet.CarList
                     If mCar.Car_No = History(0).Car_No Then
@@ -289,7 +289,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Listview1_SelectIndex is filled on MouseEnter and cleared on MouseLeave, so it holds the
-    ''' selection only while the pointer is over the button.
+    ''' selection only while the pointer is over the button; a click from the keyboard fills it here.
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         '個別GPSリクエスト
@@ -301,6 +301,7 @@ Partial Public Class Form1
 
         Dim Flg_Chk As Boolean
         Button1.Enabled = False
+        If Listview1_SelectIndex Is Nothing Then Button1_MouseEnter(sender, e)
         For i As Integer = 0 To Listview1_SelectIndex.Length - 1
             ' If CarList is Nothing, nothing is sent for any selected item.
             If Sinet.CarList IsNot Nothing Then
@@ -408,10 +409,10 @@ Partial Public Class Form1
 
             If e.Index <> 0 Then
                 e.Graphics.DrawImage(Form2.ImageList1.Images(CInt(IcoList(e.Index - 1))), e.Bounds.X, e.Bounds.Y, 16, 16)
-                e.Graphics.DrawString(ComboBox5.Items(e.Index).ToString, New Font(ComboBox5.Items(e.Index).ToString, 12), New SolidBrush(Color.Black), e.Bounds.X + Form2.ImageList1.Images(CInt(IcoList(e.Index - 1))).Width, e.Bounds.Y)
+                e.Graphics.DrawString(ComboBox5.Items(e.Index).ToString, e.Font, Brushes.Black, e.Bounds.X + Form2.ImageList1.Images(CInt(IcoList(e.Index - 1))).Width, e.Bounds.Y)
             Else
                 e.Graphics.DrawImage(Form2.ImageList1.Images(5), e.Bounds.X, e.Bounds.Y, 16, 16)
-                e.Graphics.DrawString(ComboBox5.Items(e.Index).ToString, New Font(ComboBox5.Items(e.Index).ToString, 12), New SolidBrush(Color.Black), e.Bounds.X + Form2.ImageList1.Images(5).Width, e.Bounds.Y)
+                e.Graphics.DrawString(ComboBox5.Items(e.Index).ToString, e.Font, Brushes.Black, e.Bounds.X + Form2.ImageList1.Images(5).Width, e.Bounds.Y)
 
             End If
             e.DrawFocusRectangle()
@@ -515,7 +516,7 @@ Partial Public Class Form1
         Dim IcoList() As String = ComboBox6.Tag.ToString.Split(",")
 
         e.Graphics.DrawImage(Form2.ImageList1.Images(CInt(IcoList(e.Index))), e.Bounds.X, e.Bounds.Y, 16, 16)
-        e.Graphics.DrawString(ComboBox6.Items(e.Index).ToString, New Font(ComboBox6.Items(e.Index).ToString, 12), New SolidBrush(Color.Black), e.Bounds.X + Form2.ImageList1.Images(CInt(IcoList(e.Index))).Width, e.Bounds.Y)
+        e.Graphics.DrawString(ComboBox6.Items(e.Index).ToString, e.Font, Brushes.Black, e.Bounds.X + Form2.ImageList1.Images(CInt(IcoList(e.Index))).Width, e.Bounds.Y)
 
         e.DrawFocusRectangle()
 

@@ -348,6 +348,7 @@ Partial Public Class Form1
         Dim horzResPx As Integer = GetDeviceCaps(hDc, HORZRES)
         Dim vertResPx As Integer = GetDeviceCaps(hDc, VERTRES)
         g.ReleaseHdc(hDc)
+        g.Dispose()
 
         ' For example, 1920 px across 508 mm gives 1920 * 25.4 / 508 = 96 dpi.
         res.X = horzResPx * 25.4F / horzSizeMm     ' 横dpi算出

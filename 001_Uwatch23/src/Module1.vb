@@ -451,7 +451,9 @@ Module Module1
                                 Citem.ForeColor = Color.Black
                             End If
                             Citem.SubItems(1).Text = G.AS_State
-                            Citem.SubItems(2).Text = G.AS_Last_Time.ToLongTimeString
+                            If G.AS_Last_Time <> Nothing Then
+                                Citem.SubItems(2).Text = G.AS_Last_Time.ToLongTimeString
+                            End If
                             Exit For
                         End If
 
@@ -707,11 +709,11 @@ Module Module1
                 Return
             End If
             Dim Ser As XmlSerializer = New XmlSerializer(GetType(GroUpClass))
-            Dim fs As FileStream = New FileStream(SPFile, FileMode.Open)
-            ' Deserialize throws before this assignment on a bad file, so a missing or unreadable
-            ' file leaves Sinet as it was.
-            Sinet = Ser.Deserialize(fs)
-            fs.Close()
+            Using fs As FileStream = New FileStream(SPFile, FileMode.Open)
+                ' Deserialize throws before this assignment on a bad file, so a missing or unreadable
+                ' file leaves Sinet as it was.
+                Sinet = Ser.Deserialize(fs)
+            End Using
         Catch ex As Exception
         End Try
 
@@ -728,11 +730,11 @@ Module Module1
             End If
 
             Dim Ser As XmlSerializer = New XmlSerializer(GetType(GroUpClass))
-            Dim fs As FileStream = New FileStream(SPFile, FileMode.Open)
-            ' The same rule applies to Sinet2 and GroupSavePath2: on any failure the old value
-            ' stays.
-            Sinet2 = Ser.Deserialize(fs)
-            fs.Close()
+            Using fs As FileStream = New FileStream(SPFile, FileMode.Open)
+                ' The same rule applies to Sinet2 and GroupSavePath2: on any failure the old value
+                ' stays.
+                Sinet2 = Ser.Deserialize(fs)
+            End Using
         Catch ex As Exception
 
         End Try
@@ -750,11 +752,11 @@ Module Module1
             End If
 
             Dim Ser As XmlSerializer = New XmlSerializer(GetType(SettingClass))
-            Dim fs As FileStream = New FileStream(SPFile, FileMode.Open)
-            ' STAT is replaced as a whole, so references to the previous instance no longer see
-            ' the loaded data.
-            STAT = Ser.Deserialize(fs)
-            fs.Close()
+            Using fs As FileStream = New FileStream(SPFile, FileMode.Open)
+                ' STAT is replaced as a whole, so references to the previous instance no longer see
+                ' the loaded data.
+                STAT = Ser.Deserialize(fs)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
@@ -873,7 +875,8 @@ Module Module1
 
         For Each Ctrl As Button In Ctrls
             If Ctrl.Enabled Then
-                If Ctrl.Tag = Serial_Number.ToString Then
+                ' The tag holds both serial numbers as "serial1-serial2"; either one matches.
+                If Ctrl.Tag.ToString.Split("-"c).Contains(Serial_Number.ToString) Then
                     ' Command &H2000 marks the button light pink; any other command marks it light
                     ' salmon. Disabled buttons are left unchanged.
                     If Cmd = &H2000 Then

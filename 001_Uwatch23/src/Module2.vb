@@ -162,6 +162,8 @@ Module Module2
 
 
         Dim DBF_Name As String
+        Dim conn As New ADODB.Connection
+        Dim rs As New ADODB.Recordset
         Try
             mtx.WaitOne()
             'mdbにデータ書き込み
@@ -257,8 +259,6 @@ Module Module2
                 Catalog = Nothing
             End If
 
-            Dim conn As New ADODB.Connection
-            Dim rs As New ADODB.Recordset
             'mdbファイルに接続
             conn.Open("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb")
             '移動局情報テーブルを操作可能にする
@@ -293,6 +293,8 @@ Module Module2
             rs = Nothing
             mtx.ReleaseMutex()
         Catch ex As Exception
+            If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If conn IsNot Nothing AndAlso conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             Form2.TimerMDB_Retry.Enabled = True
             ' MDB_rCNT is the queue length. The array grows by one and the record goes in the new
             ' last slot, e.g. MDB_rCNT = 3 means slots 0 to 2.
@@ -309,6 +311,10 @@ Module Module2
 
             '新しいMDBファイルを作成する
             Dim DBF_Name As String
+            Dim conn As New ADODB.Connection
+            Dim rs As New ADODB.Recordset
+            ' Done counts the queued records already written.
+            Dim Done As Integer = 0
             Try
                 'mdbにデータ書き込み
                 DBF_Name = Now.Year.ToString & Now.Month.ToString("00") & Now.Day.ToString("00")
@@ -318,8 +324,7 @@ Module Module2
                     IO.Directory.CreateDirectory(Application.StartupPath & "\GPS_Data")
                 End If
 
-                ' A file made here has 操作 in place of 高度. The insert below writes neither, so it
-                ' works with a file made by either routine.
+                ' A file made here has the same columns as one made by GPS_MDBsave.
                 If File.Exists(Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb") = False Then
                     ' mdbの作成
                     Dim guid As New Guid("00000602-0000-0010-8000-00AA006D2EA4")
@@ -372,8 +377,8 @@ Module Module2
 
                         .Columns.Append("ステータス", ADOX.DataTypeEnum.adVarWChar)
                         .Columns("ステータス").Attributes = ADOX.ColumnAttributesEnum.adColNullable
-                        .Columns.Append("操作", ADOX.DataTypeEnum.adVarWChar)
-                        .Columns("操作").Attributes = ADOX.ColumnAttributesEnum.adColNullable
+                        .Columns.Append("高度", ADOX.DataTypeEnum.adVarWChar)
+                        .Columns("高度").Attributes = ADOX.ColumnAttributesEnum.adColNullable
 
                         .Columns.Append("処理時刻", ADOX.DataTypeEnum.adDate)
                         .Columns("処理時刻").Attributes = ADOX.ColumnAttributesEnum.adColNullable
@@ -398,8 +403,6 @@ Module Module2
                 End If
 
 
-                Dim conn As New ADODB.Connection
-                Dim rs As New ADODB.Recordset
                 'mdbファイルに接続
                 conn.Open("Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb")
                 '移動局情報テーブルを操作可能にする
@@ -419,21 +422,29 @@ Module Module2
                     rs.Fields("内容").Value = ""
                     rs.Fields("住所").Value = MDBRetry.MDB_rSTAT(i).AS_jyusho
                     rs.Fields("ドライバー").Value = ""
+                    rs.Fields("高度").Value = MDBRetry.MDB_rSTAT(i).AS_ALT.ToString
                     rs.Fields("処理時刻").Value = Now
                     rs.Update()
+                    Done = i + 1
                 Next
                 rs.Close()
                 conn.Close()
                 conn = Nothing
                 rs = Nothing
 
-                ' The queue is cleared only after every record has been updated; on any failure it
-                ' is kept and the timer switched back on. Setting the array to Nothing is fine
-                ' because ReDim Preserve in GPS_MDBsave creates a new one.
+                ' The queue is cleared only after every record has been updated; on any failure the
+                ' records not yet written are kept and the timer switched back on. Setting the array
+                ' to Nothing is fine because ReDim Preserve in GPS_MDBsave creates a new one.
                 MDBRetry.MDB_rSTAT = Nothing
                 MDB_rCNT = 0
 
             Catch ex As Exception
+                If rs IsNot Nothing AndAlso rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+                If conn IsNot Nothing AndAlso conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
+                If Done > 0 Then
+                    MDBRetry.MDB_rSTAT = MDBRetry.MDB_rSTAT.Skip(Done).ToArray
+                    MDB_rCNT -= Done
+                End If
                 Form2.TimerMDB_Retry.Enabled = True
             End Try
         Finally
@@ -513,7 +524,7 @@ Module Module2
                 Form1.DataGridView1.Columns("状態").DisplayIndex = 0
                 Form1.DataGridView1.Columns("日付時刻").DisplayIndex = 1
                 ' Indexes follow the column order the writers create: 0 No, 1 日付時刻, 2 車両番号, 3 状態
-                ' ... 13 高度 or 操作, 14 処理時刻. Only 1, 3 and 13 stay visible, so changing the table's
+                ' ... 13 高度, 14 処理時刻. Only 1, 3 and 13 stay visible, so changing the table's
                 ' column order changes what is hidden.
                 Form1.DataGridView1.Columns(0).Visible = False
                 Form1.DataGridView1.Columns(2).Visible = False

@@ -17,7 +17,7 @@ Public Class MyToolStripRenderer
                     Using background As New SolidBrush(Color.FromArgb(128, e.Item.BackColor))
                         e.Graphics.FillRectangle(background, e.Item.ContentRectangle)
                     End Using
-                    e.Graphics.DrawRectangle(New Pen(Color.RoyalBlue), e.Item.ContentRectangle)
+                    e.Graphics.DrawRectangle(Pens.RoyalBlue, e.Item.ContentRectangle)
                 End If
             Case Else
                 Using background As New SolidBrush(e.Item.BackColor)

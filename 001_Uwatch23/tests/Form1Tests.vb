@@ -122,15 +122,19 @@ Public Class Form1Tests
                    Dim center As PointLL = f.MpgMap1.GetMapCenter()
                    msg = Ui.Answer(DialogResult.OK)
                    f.ToolStripMenuItem1.PerformClick()
-                   Assert.Equal(center.Y, Settings.Home_Lat)
+                   ' kept in the vehicles' datum
+                   Assert.Equal(MpgTransform.Tky2Jgd.GetInstance("latest").ToJgd(center), New PointLL(Settings.Home_Lon, Settings.Home_Lat))
                    Assert.Equal(f.MpgMap1.MapScale, Settings.Home_Scale)
                    Dim homeScale = f.MpgMap1.MapScale
                    ScaleButton(f, "1/10万広域").PerformClick()
+                   f.MpgMap1.MapCenter = New PointLL(center.X + 60000, center.Y + 60000)
                    f.ToolStripButton4.PerformClick()
                    Assert.Equal(homeScale, f.MpgMap1.MapScale)
-                   Dim tky = MpgTransform.Tky2Jgd.GetInstance("latest").ToTky(center)
-                   Assert.Equal(tky, f.MpgMap1.GetMapCenter())
-                   Assert.Equal(tky, f.MpgMap2.GetMapCenter())
+                   ' back where home was set, to the millisecond of arc that the datum round trip rounds
+                   For Each c In {f.MpgMap1.GetMapCenter(), f.MpgMap2.GetMapCenter()}
+                       Assert.InRange(c.X, center.X - 1, center.X + 1)
+                       Assert.InRange(c.Y, center.Y - 1, center.Y + 1)
+                   Next
                End Sub)
     End Sub
 

@@ -204,6 +204,11 @@ Public Class Form2Tests
                        Assert.True(Until(Function() F2.Cmd_Ack))
                        F1.Button2.PerformClick()
                        Assert.Equal({"REQ,102,20002", "REQ,901,29001"}, {R.Read(), R.Read()})
+                       ' pressed from the keyboard, with the pointer not over the button
+                       Ui.Raise(F1, "Button1_MouseLeave", EventArgs.Empty)
+                       Row("2号車").Selected = True
+                       F1.Button1.PerformClick()
+                       Assert.Equal("REQ,102,20002", R.Read())
                    End Using
                    F2.StopCAP()
                    Row("2号車").Selected = True

@@ -257,7 +257,10 @@ Public Class RecordsTests
                    F1.DateTimePicker1.Value = Today
                    MDB_Serch("7")
                    Assert.Equal({"出発", "到着"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("状態"))))
-                   Assert.True(dt.Columns.Contains("操作"))
+                   Assert.Equal({"12", "12"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("高度"))))
+                   ' the day's file made by the retry takes the next report as it comes
+                   Save("7", "停車", "10:00:00")
+                   Assert.Equal(0, MDB_rCNT)
                End Sub)
     End Sub
 

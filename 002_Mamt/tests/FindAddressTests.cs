@@ -61,6 +61,9 @@ public class FindAddressTests
 		Assert.Null(Wait<ResultsKey>());
 		Thread.Sleep(2000);
 		Assert.Equal(1, finished);
+		f.FindAddressKeyCancel(); // again, with nothing running
+		Assert.Null(Wait<ResultsKey>());
+		Assert.Equal(2, finished);
 	}
 
 	[Fact]

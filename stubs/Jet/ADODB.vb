@@ -1,6 +1,7 @@
 ' Stand-in for the ADODB COM library (ActiveX Data Objects) that appends records to the .mdb files
 ' kept by JetFile.vb: Connection.Open on an existing database, Recordset.Open on a SELECT, then
-' AddNew, Fields(name).Value and Update write one row. Only the members the program calls are here.
+' AddNew, Fields(name).Value and Update write one row; State tells whether one is open. Only the
+' members the program calls are here.
 Imports Jet
 
 Namespace Global.ADODB
@@ -11,6 +12,11 @@ Namespace Global.ADODB
 
     Public Enum LockTypeEnum
         adLockOptimistic = 3
+    End Enum
+
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
     End Enum
 
     Public Class Connection
@@ -27,6 +33,12 @@ Namespace Global.ADODB
             If Path Is Nothing Then Throw New InvalidOperationException("Operation is not allowed when the object is closed.")
             Path = Nothing
         End Sub
+
+        Public ReadOnly Property State As ObjectStateEnum
+            Get
+                Return If(Path Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+            End Get
+        End Property
     End Class
 
     Public Class Recordset
@@ -70,6 +82,12 @@ Namespace Global.ADODB
             Table = Nothing
             Buffer = Nothing
         End Sub
+
+        Public ReadOnly Property State As ObjectStateEnum
+            Get
+                Return If(Table Is Nothing, ObjectStateEnum.adStateClosed, ObjectStateEnum.adStateOpen)
+            End Get
+        End Property
     End Class
 
     Public Class Fields

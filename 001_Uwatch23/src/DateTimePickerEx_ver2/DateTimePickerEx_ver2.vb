@@ -55,6 +55,7 @@ Public Class DateTimePickerEx_ver2
 
 
             g.DrawImage(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height), 0, 0, bmp.Width, bmp.Height, GraphicsUnit.Pixel, attr)
+            attr.Dispose()
         End Using
 
         ' The caller owns the returned bitmap and must dispose it.

@@ -35,8 +35,7 @@ namespace Mamt
 		/// </summary>
 		public void FindAddressKeyCancel()
 		{
-			if (m_proc == null) { return; }
-			m_proc.Exited -= _Process_Exited_Key;
+			if (m_proc != null) { m_proc.Exited -= _Process_Exited_Key; }
 			_ProcessCancel_Key();
 		}
 
@@ -56,8 +55,7 @@ namespace Mamt
 		/// </summary>
 		public void FindAddressCoordCancel()
 		{
-			if (m_proc == null) { return; }
-			m_proc.Exited -= _Process_Exited_Coord;
+			if (m_proc != null) { m_proc.Exited -= _Process_Exited_Coord; }
 			_ProcessCancel_Coord();
 		}
 

@@ -78,7 +78,10 @@ namespace Mamt
 		#region list
 		internal void _DisposeProcess()
 		{
-			m_proc.Dispose();
+			if (m_proc != null)
+			{
+				m_proc.Dispose();
+			}
 			m_proc = null;
 		}
 		internal  void _Process_Exited_List(object sender, EventArgs e)

@@ -149,6 +149,7 @@ namespace Mamt
 			}
 			catch(Exception )
 			{
+				System.IO.File.Delete(tempPath);
 				throw new FindException.FindAddressException("パラメータファイルの作成ができません。");
 			}
 
