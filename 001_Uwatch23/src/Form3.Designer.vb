@@ -22,7 +22,7 @@ Partial Class Form3
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.MonthCalendarEx1 = New Uwatch2._3.MonthCalendarExTest.MonthCalendarEx()
+        Me.MonthCalendarEx1 = New Uwatch2._3.MonthCalendarEx.MonthCalendarEx()
         Me.Button1 = New System.Windows.Forms.Button()
         Me.Button2 = New System.Windows.Forms.Button()
         Me.SuspendLayout()
@@ -73,7 +73,7 @@ Partial Class Form3
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents MonthCalendarEx1 As Uwatch2._3.MonthCalendarExTest.MonthCalendarEx
+    Friend WithEvents MonthCalendarEx1 As Uwatch2._3.MonthCalendarEx.MonthCalendarEx
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents Button2 As System.Windows.Forms.Button
 End Class

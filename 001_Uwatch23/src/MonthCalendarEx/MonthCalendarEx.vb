@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Windows.Forms
 
-Namespace MonthCalendarExTest
+Namespace MonthCalendarEx
     ''' <summary>
     ''' Addtional properties and methods of the standard .NET MonthCalendar control.
     ''' </summary>
