@@ -69,7 +69,7 @@ Partial Public Class Form1
                                 ' shown as "42.5km/h".
                                 msg &= "速度:" & (History(i).Speed / 100).ToString("0.0") & "km/h" & vbCrLf
                                 msg &= "場所:" & History(i).jyusho
-                                Hit_ID = CStr(ret(2))
+                                Hit_ID = ret(2)
                                 Exit For
                             End If
                         End If
@@ -85,7 +85,7 @@ Partial Public Class Form1
                                 msg &= "状態:" & STAT.Foma_STAT(i).AS_State & vbCrLf
                                 msg &= "速度:" & (STAT.Foma_STAT(i).AS_Speed / 100).ToString("0.0") & "km/h" & vbCrLf
                                 msg &= "場所:" & STAT.Foma_STAT(i).AS_jyusho
-                                Hit_ID = CStr(ret(2))
+                                Hit_ID = ret(2)
                                 Exit For
                             End If
                         Next
@@ -410,8 +410,7 @@ Partial Public Class Form1
 
         MpgMap1.MapScale = My.Settings.Home_Scale
         Dim pos As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
-        ' CInt rounds the saved values to whole map units.
-        Dim center As PointLL = New PointLL(CInt(My.Settings.Home_Lon), CInt(My.Settings.Home_Lat))
+        Dim center As PointLL = New PointLL(My.Settings.Home_Lon, My.Settings.Home_Lat)
         ' The stored home values are converted with ToTky before centering, so the map gets the
         ' same datum as the vehicle positions.
         center = pos.ToTky(center)

@@ -586,7 +586,7 @@ Module Module1
                 ' Every vehicle button shares this name so Controls.Find can collect them all. The
                 ' Tag "serial1-serial2" is what clicks match on.
                 Citem.Name = "CarList_But"
-                Citem.Tag = G.SerialNumber1.ToString & "-" & G.SerialNumber2.ToString
+                Citem.Tag = G.SerialNumber1 & "-" & G.SerialNumber2
                 ' A registered car's button stays disabled until a live status entry with the same
                 ' car number exists.
                 Citem.Enabled = False

@@ -490,8 +490,8 @@ Module Module2
             ' The second parameter matches rows whose vehicle number is stored with a leading "*".
             ' "=" compares literally, so "*" is not a wildcard here.
             cmd.CommandText = "SELECT * FROM 移動局情報 WHERE 車両番号 = ? or 車両番号 = ?"
-            cmd.Parameters.AddWithValue("@Car_No", Car_No.ToString)
-            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No.ToString)
+            cmd.Parameters.AddWithValue("@Car_No", Car_No)
+            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No)
             Dim Ds As New DataSet
             Da.Fill(Ds)
             dt = Ds.Tables(0)
@@ -788,8 +788,8 @@ Module Module2
             Dim cmd As OleDbCommand = Con.CreateCommand()
             Dim Da As New OleDbDataAdapter(cmd)
             cmd.CommandText = "SELECT * FROM 移動局情報 WHERE (車両番号 = ? or 車両番号 = ?) and (状態 LIKE '出発%' or 状態 LIKE '到着%')"
-            cmd.Parameters.AddWithValue("@Car_No", Car_No.ToString)
-            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No.ToString)
+            cmd.Parameters.AddWithValue("@Car_No", Car_No)
+            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No)
             Dim Ds As New DataSet
             Da.Fill(Ds)
             dtRep = Ds.Tables(0)
@@ -866,8 +866,8 @@ Module Module2
             Dim cmd As OleDbCommand = Con.CreateCommand()
             Dim Da As New OleDbDataAdapter(cmd)
             cmd.CommandText = "SELECT * FROM 移動局情報 WHERE (車両番号 = ? or 車両番号 = ?) and (状態 LIKE '出発%' or 状態 LIKE '到着%')"
-            cmd.Parameters.AddWithValue("@Car_No", Car_No.ToString)
-            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No.ToString)
+            cmd.Parameters.AddWithValue("@Car_No", Car_No)
+            cmd.Parameters.AddWithValue("@Car_No2", "*" & Car_No)
             Dim Ds As New DataSet
             Da.Fill(Ds)
             dtRep = Ds.Tables(0)
