@@ -84,11 +84,7 @@ Partial Public Class Form1
             Label4.Left = ComboBox2.Right + 8
             TextBox2.Left = Label4.Right + 4
 
-            Dim sz As Size = TextRenderer.MeasureText(TextBox2.Text.ToString, TextBox2.Font)
-
-            i = sz.Width
-
-            TextBox2.Width = i
+            TextBox2.Width = TextRenderer.MeasureText(TextBox2.Text, TextBox2.Font).Width
             CheckBox1.Left = TextBox2.Right + 8
 
         End If

@@ -144,9 +144,7 @@ Partial Public Class Form1
 
                 ' The status bar shows JGD coordinates. Any failure in the conversion is swallowed
                 ' below, so the labels keep their last values.
-                Dim pos As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
-
-                c(0) = pos.ToJgd(c(0))
+                c(0) = MpgTransform.Tky2Jgd.GetInstance("latest").ToJgd(c(0))
 
 
                 If Not (c Is Nothing) Then

@@ -73,8 +73,7 @@ Partial Public Class Form1
                 Module1.Stpt = New PointLL(My.Settings.BaseMarker_Lon, My.Settings.BaseMarker_Lat)          '20170328修正
                 ' The marker point goes through ToJgd before measuring; station coordinates are
                 ' used as stored.
-                Dim trns As Tky2Jgd = Tky2Jgd.GetInstance("latest")
-                Module1.Stpt = trns.ToJgd(Module1.Stpt)
+                Module1.Stpt = Tky2Jgd.GetInstance("latest").ToJgd(Module1.Stpt)
                 Dim str_Dist As String = ""
                 For ii As Integer = 0 To (Module1.STAT.Foma_STAT.Length - 1)
                     ' The base station's own entry is labelled 親局 and skipped by Continue For, so

@@ -102,8 +102,7 @@ Partial Public Class Form1
         'フォーム設定
         splashScreen.SetMessage("フォームの設定中")
 
-        Dim osVersion As OperatingSystem = Environment.OSVersion
-        OS_VersionMajor = osVersion.Version.Major
+        OS_VersionMajor = Environment.OSVersion.Version.Major
 
         ToolStripManager.Renderer = New MyToolStripRenderer
         ToolStripLabel1.BackColor = Color.Transparent
@@ -204,10 +203,8 @@ Partial Public Class Form1
         Call MpgMap1.SetDPI(dpi1.X, dpi1.Y)
 
 
-        Dim assembly As System.Reflection.Assembly = _
-            System.Reflection.Assembly.GetExecutingAssembly()
         Dim resourceNames As String() = _
-            assembly.GetManifestResourceNames()
+            System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceNames()
         Dim resourceName As String
         For Each resourceName In resourceNames
             Console.WriteLine(resourceName)

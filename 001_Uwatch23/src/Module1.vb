@@ -305,8 +305,6 @@ Module Module1
 
         If Sinet.CarList IsNot Nothing Then
             For Each Car In Sinet.CarList
-                Dim Cgroup As New System.Windows.Forms.ListViewGroup
-
                 ' Column order here is what other code reads by index: 0 No, 1 GroupNo, 2
                 ' GroupName, 3 serial, 4 Car_No, 5 Name, 6 Area, 7 IconIndex, 8 AS_Checked.
                 Dim Citem As New System.Windows.Forms.ListViewItem
@@ -576,7 +574,6 @@ Module Module1
         For Each G In Sinet.CarList
             ' A group index of -1 means all groups.
             If Groupidx = G.GroupNo Or Groupidx = -1 Then
-                Dim Mcar As New System.Windows.Forms.ListViewGroup
                 Dim Citem As New Button
                 Citem.AutoSize = True
                 Citem.ImageList = Form2.ImageList1
@@ -613,7 +610,6 @@ Module Module1
             For Each Sitem In STAT.Foma_STAT
                 If Sitem.GroupNo = Groupidx Or Groupidx = -1 Then
                     If Sitem.Guest Then
-                        Dim Mcar As New System.Windows.Forms.ListViewGroup
                         Dim Citem As New Button
                         Citem.AutoSize = True
                         Citem.ImageList = Form2.ImageList1
@@ -772,11 +768,6 @@ Module Module1
 
             Dim SParentPath As String = TCPSavePath
 
-            If File.Exists(SParentPath) Then
-            Else
-            End If
-
-
             Dim Ser_P As XmlSerializer = New XmlSerializer(GetType(SettingClass))
             Dim fs_P As FileStream = New FileStream(SParentPath, FileMode.Create)
             Ser_P.Serialize(fs_P, STAT)
@@ -835,8 +826,7 @@ Module Module1
         Next
         Form2.ComboBox9.Tag = Groupstr
         If Form2.ListView3.SelectedItems.Count > 0 Then
-            Dim SelectedItem As ListViewItem = Form2.ListView3.SelectedItems(0)
-            Form2.ComboBox9.SelectedItem = SelectedItem.SubItems(2).Text
+            Form2.ComboBox9.SelectedItem = Form2.ListView3.SelectedItems(0).SubItems(2).Text
         Else
             If Form2.ComboBox9.Items.Count > 0 Then Form2.ComboBox9.SelectedIndex = 0
         End If
@@ -967,7 +957,6 @@ Module Module1
         mapCenter = Form1.MpgMap1.GetMapCenter()
 
         MaxScale = Form1.MpgMap1.GetMaxScale(mapCenter)
-        MaxScale = Form1.MpgMap1.GetMaxScale(mapCenter)
         NowScale = Form1.MpgMap1.MapScale
         Dim Ctrls() As Control = Form1.FlowLayoutPanel2.Controls.Find("MapLayer_But", True)
 
@@ -1064,16 +1053,11 @@ Module Module1
         Citem.Text = ScaleStr
         Citem.Name = "MapLayer_But"
         Citem.Tag = Scale.ToString & "," & MAX.ToString & "," & MIN.ToString
-        Dim mapCenter As PointLL
-
-        mapCenter = Form1.MpgMap1.GetMapCenter()
-        Dim sacleStrs() As String
-        sacleStrs = Citem.Tag.ToString.Split(","c)
-        Dim MaxScale = Form1.MpgMap1.GetMaxScale(mapCenter)
+        Dim MaxScale = Form1.MpgMap1.GetMaxScale(Form1.MpgMap1.GetMapCenter())
 
         ' The current scale picks the highlighted button. MapScale_Index here is the 1-based
         ' button number, whereas MapScaleButtonChg stores a 0-based position.
-        If CInt(sacleStrs(1)) >= NowScale And NowScale >= CInt(sacleStrs(2)) Then
+        If MAX >= NowScale And NowScale >= MIN Then
             Citem.BackColor = Color.LightSalmon
             MapScale_Index = No
         Else

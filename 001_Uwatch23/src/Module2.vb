@@ -175,7 +175,6 @@ Module Module2
             End If
             If File.Exists(Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb") = False Then
                 ' mdbの作成
-                Dim guid As New Guid("00000602-0000-0010-8000-00AA006D2EA4")
                 Dim Catalog As ADOX.Catalog
                 ' The ADOX objects are created by ProgID and cast. If the class is not registered,
                 ' this throws and the record goes to the retry queue.
@@ -186,7 +185,6 @@ Module Module2
 
                 ' フィールドの追加(テーブル作成)
                 Dim Columns1 As ADOX.Column
-                guid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
                 Columns1 = CType(CreateObject("ADOX.Column"), ADOX.Column)
 
                 Columns1.Name = "No"
@@ -198,7 +196,6 @@ Module Module2
 
                 'テーブル作成
                 Dim Table As ADOX.Table '新しいテーブル
-                guid = New Guid("00000609-0000-0010-8000-00AA006D2EA4")
                 Table = CType(CreateObject("ADOX.Table"), ADOX.Table)
 
                 With Table
@@ -327,7 +324,6 @@ Module Module2
                 ' A file made here has the same columns as one made by GPS_MDBsave.
                 If File.Exists(Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb") = False Then
                     ' mdbの作成
-                    Dim guid As New Guid("00000602-0000-0010-8000-00AA006D2EA4")
                     Dim Catalog As ADOX.Catalog
                     Catalog = CType(CreateObject("ADOX.Catalog"), ADOX.Catalog)
 
@@ -335,7 +331,6 @@ Module Module2
 
                     ' フィールドの追加(テーブル作成)
                     Dim Columns1 As ADOX.Column
-                    guid = New Guid("0000061B-0000-0010-8000-00AA006D2EA4")
                     Columns1 = CType(CreateObject("ADOX.Column"), ADOX.Column)
 
                     Columns1.Name = "No"
@@ -345,7 +340,6 @@ Module Module2
 
                     'テーブル作成
                     Dim Table As ADOX.Table '新しいテーブル
-                    guid = New Guid("00000609-0000-0010-8000-00AA006D2EA4")
                     Table = CType(CreateObject("ADOX.Table"), ADOX.Table)
 
                     With Table
@@ -480,9 +474,7 @@ Module Module2
     Public Sub MDB_Serch(ByVal Car_No As String)
         'DBFの該当データを抽出
         Dim DBF_Name As String
-        Dim X As String
-        X = Form1.DateTimePicker1.Value.Year.ToString
-        DBF_Name = X + Form1.DateTimePicker1.Value.Month.ToString("00") + Form1.DateTimePicker1.Value.Day.ToString("00")
+        DBF_Name = Form1.DateTimePicker1.Value.Year.ToString + Form1.DateTimePicker1.Value.Month.ToString("00") + Form1.DateTimePicker1.Value.Day.ToString("00")
         If File.Exists(Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb") Then
             Dim Con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb")
             Dim cmd As OleDbCommand = Con.CreateCommand()
@@ -608,8 +600,7 @@ Module Module2
                 ' PointLL takes longitude first.
                 txt1.Point = New MpgCommon.PointLL(History(Index).Lon, History(Index).Lat)
                 '東京測地系に変換
-                Dim tky2jgd As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
-                txt1.Point = tky2jgd.ToTky(txt1.Point)
+                txt1.Point = MpgTransform.Tky2Jgd.GetInstance("latest").ToTky(txt1.Point)
 
                 txt1.Icon = Rotate(History(Index).IconIndex, History(Index).Course, Pen_Color)
 
@@ -780,9 +771,7 @@ Module Module2
     Public Sub MDB_SerchReport(ByVal Car_No As String)
         'DBFの該当データを抽出
         Dim DBF_Name As String
-        Dim X As String
-        X = Form1.DateTimePicker2.Value.Year.ToString
-        DBF_Name = X + Form1.DateTimePicker2.Value.Month.ToString("00") + Form1.DateTimePicker2.Value.Day.ToString("00")
+        DBF_Name = Form1.DateTimePicker2.Value.Year.ToString + Form1.DateTimePicker2.Value.Month.ToString("00") + Form1.DateTimePicker2.Value.Day.ToString("00")
         If File.Exists(Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb") Then
             Dim Con As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Application.StartupPath & "\GPS_Data\" & DBF_Name & ".mdb")
             Dim cmd As OleDbCommand = Con.CreateCommand()
@@ -849,9 +838,7 @@ Module Module2
     Public Sub MDB_SerchReportF4(ByVal Car_No As String)
         'DBFの該当データを抽出
         Dim DBF_Name As String
-        Dim X As String
-        X = Form1.DateTimePicker2.Value.Year.ToString
-        DBF_Name = X + Form1.DateTimePicker2.Value.Month.ToString("00") + Form1.DateTimePicker2.Value.Day.ToString("00")
+        DBF_Name = Form1.DateTimePicker2.Value.Year.ToString + Form1.DateTimePicker2.Value.Month.ToString("00") + Form1.DateTimePicker2.Value.Day.ToString("00")
         Dim i As Integer
         Dim CarNam As String = ""
         ' CarNam stays empty when Car_No is not in Sinet.CarList.
@@ -886,7 +873,6 @@ Module Module2
             ' i counts the rows added, so Items(i - 1) is always the last row.
             Dim SyucchaOK As Boolean = False
             Dim TouchaOK As Boolean = False
-            Dim Syucchadate As Date
             Dim Toutyadate As Date
 
             For Each line In View
@@ -906,7 +892,6 @@ Module Module2
                             Item.SubItems.Add(CarNam)
                             Item.Checked = True
                             Form4.ListView1.Items.Add(Item)
-                            Syucchadate = DateTime.Parse(Item.SubItems(2).Text)
                             Item = Nothing
                             i = i + 1
                         Else

@@ -153,14 +153,12 @@ Namespace MonthCalendarEx
             ' days is row 2, column 3.
             Dim y As Integer = difference.Days \ 7
             Dim x As Integer = difference.Days Mod 7
-            Dim yPaddingMeasure, xPaddingMeasure As Integer
+            Dim yPaddingMeasure As Integer
             ' Windows 2000以降のOSでは表示用の座標をボールドフォント幅だけ修正する
             If OS_VersionMajor = 5 Then
                 ' Major version 5 gets 1 px top padding, and later versions get 5 px.
-                xPaddingMeasure = 1
                 yPaddingMeasure = 1
             Else
-                xPaddingMeasure = 1
                 yPaddingMeasure = 5
             End If
 

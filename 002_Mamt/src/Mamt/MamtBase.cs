@@ -147,9 +147,7 @@ namespace Mamt
 								{
 
 									// 文字列をコンマ区切りにしてリストにいれます
-									string csvcolumn = ",";
-									char[] spritcsvcolumn = csvcolumn.ToCharArray();
-									string[] strAryCsv = str.Split(spritcsvcolumn);
+									string[] strAryCsv = str.Split(',');
 
 									ResultList r = new ResultList();
 									r.Name = strAryCsv[0];
@@ -288,9 +286,7 @@ namespace Mamt
 								{
 
 									// 文字列をコンマ区切りにしてリストにいれます
-									string csvcolumn = ",";
-									char[] spritcsvcolumn = csvcolumn.ToCharArray();
-									string[] strAryCsv = str.Split(spritcsvcolumn);
+									string[] strAryCsv = str.Split(',');
 
 									ResultKey r = new ResultKey();
 									r.Ken = strAryCsv[0];
@@ -434,9 +430,7 @@ namespace Mamt
 								{
 
 									// 文字列をコンマ区切りにしてリストにいれます
-									string csvcolumn = ",";
-									char[] spritcsvcolumn = csvcolumn.ToCharArray();
-									string[] strAryCsv = str.Split(spritcsvcolumn);
+									string[] strAryCsv = str.Split(',');
 
 									ResultPost r = new ResultPost();
 									r.Ken = strAryCsv[0];
@@ -576,9 +570,7 @@ namespace Mamt
 								{
 
 									// 文字列をコンマ区切りにしてリストにいれます
-									string csvcolumn = ",";
-									char[] spritcsvcolumn = csvcolumn.ToCharArray();
-									string[] strAryCsv = str.Split(spritcsvcolumn);
+									string[] strAryCsv = str.Split(',');
 
 									ResultAnaly r = new ResultAnaly();
 									r.Ken = strAryCsv[0];
@@ -725,9 +717,7 @@ namespace Mamt
 								{
 
 									// 文字列をコンマ区切りにしてリストにいれます
-									string csvcolumn = ",";
-									char[] spritcsvcolumn = csvcolumn.ToCharArray();
-									string[] strAryCsv = str.Split(spritcsvcolumn);
+									string[] strAryCsv = str.Split(',');
 
 									ResultCoord r = new ResultCoord();
 									r.Ken = strAryCsv[0];
