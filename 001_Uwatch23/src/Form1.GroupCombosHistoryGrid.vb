@@ -111,7 +111,7 @@ Partial Public Class Form1
 
 
             '写真表示
-            Dim aa() As String = ComboBox1.Tag.ToString.Split(CChar(","))
+            Dim IcoList() As String = ComboBox1.Tag.ToString.Split(CChar(","))
 
             '選択がすべて以外
             If e.Index <> 0 Then
@@ -119,12 +119,12 @@ Partial Public Class Form1
                 ' Tag holds one icon index per item except item 0, which is "全グループ" and uses fixed
                 ' icon 5, so item n reads entry n-1. For example, with Tag "3,7," item 1 uses icon
                 ' 3 and item 2 uses icon 7.
-                e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))), e.Bounds.X, e.Bounds.Y, 16, 16)
+                e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(IcoList(e.Index - 1))), e.Bounds.X, e.Bounds.Y, 16, 16)
 
                 '文字の描画
                 e.Graphics.DrawString(ComboBox1.Items(e.Index).ToString, _
                     e.Font, _
-                    Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
+                    Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(IcoList(e.Index - 1))).Width, e.Bounds.Y)
 
             Else
 
@@ -208,17 +208,17 @@ Partial Public Class Form1
             ' Unlike ComboBox1, nothing is drawn until Tag has been set.
             If ComboBox3.Tag IsNot Nothing Then
                 '写真表示
-                Dim aa() As String = ComboBox3.Tag.ToString.Split(CChar(","))
+                Dim IcoList() As String = ComboBox3.Tag.ToString.Split(CChar(","))
 
                 '選択がすべて以外
                 If e.Index <> 0 Then
 
-                    e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))), e.Bounds.X, e.Bounds.Y, 16, 16)
+                    e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(IcoList(e.Index - 1))), e.Bounds.X, e.Bounds.Y, 16, 16)
 
                     '文字の描画
                     e.Graphics.DrawString(ComboBox3.Items(e.Index).ToString, _
                         e.Font, _
-                        Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index - 1))).Width, e.Bounds.Y)
+                        Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(IcoList(e.Index - 1))).Width, e.Bounds.Y)
 
                 Else
 
@@ -354,17 +354,17 @@ Partial Public Class Form1
             e.DrawBackground()  '背景
 
             '写真表示
-            Dim aa() As String = ComboBox4.Tag.ToString.Split(CChar(","))
+            Dim IcoList() As String = ComboBox4.Tag.ToString.Split(CChar(","))
 
             ' This list has no "全グループ" entry, so Tag entry n belongs to item n with no offset. The
             ' trailing comma leaves an empty last entry, but it is never read because there is one
             ' entry per item.
-            e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(aa(e.Index))), e.Bounds.X, e.Bounds.Y, 16, 16)
+            e.Graphics.DrawImage(Form2.ImageList1.Images.Item(CInt(IcoList(e.Index))), e.Bounds.X, e.Bounds.Y, 16, 16)
 
             '文字の描画
             e.Graphics.DrawString(ComboBox4.Items(e.Index).ToString, _
                 e.Font, _
-                Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(aa(e.Index))).Width, e.Bounds.Y)
+                Brushes.Black, e.Bounds.X + Form2.ImageList1.Images.Item(CInt(IcoList(e.Index))).Width, e.Bounds.Y)
 
 
             '選択されているか調べて、フォーカスの四角を描く

@@ -221,12 +221,12 @@ Partial Public Class Form1
         ' the on-screen center.
         Dim mCenter As PointLL = MpgMap1.GetMapCenter
         '描画設定
-        Dim soldDpi As PointF = MpgMap1.SetDPI(e.Graphics.DpiX, e.Graphics.DpiY)
+        Dim oldDpi As PointF = MpgMap1.SetDPI(e.Graphics.DpiX, e.Graphics.DpiY)
         MpgMap1.SetMapCenter(mCenter)
         '描画
-        MpgMap1.MapPrint(e.Graphics, frec, New PointF(soldDpi.X / e.Graphics.DpiX, soldDpi.Y / e.Graphics.DpiY))
+        MpgMap1.MapPrint(e.Graphics, frec, New PointF(oldDpi.X / e.Graphics.DpiX, oldDpi.Y / e.Graphics.DpiY))
         '描画設定解除
-        MpgMap1.SetDPI(soldDpi.X, soldDpi.Y)
+        MpgMap1.SetDPI(oldDpi.X, oldDpi.Y)
         ' The border uses the unconverted MarginBounds, because the Graphics object already works
         ' in hundredths of an inch.
         e.Graphics.DrawRectangle(New Pen(Color.DimGray), e.MarginBounds)
@@ -321,8 +321,8 @@ Partial Public Class Form1
                     Dim Chars() As Char = {"("c, ")"c}
                     Dim Y As String = ListView1.Items(Listview1_SelectIndex(i)).Text
                     Y = Chars.Aggregate(Y, Function(X As String, Z As Char) X.Replace(Z, ""))
-                    Dim Carttt() As String = Y.Split({"-"c})
-                    Form2.Send_GPSrequestCMD(Carttt(0), Carttt(1), False)
+                    Dim Serials() As String = Y.Split({"-"c})
+                    Form2.Send_GPSrequestCMD(Serials(0), Serials(1), False)
                 End If
             End If
         Next

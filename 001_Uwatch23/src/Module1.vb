@@ -949,7 +949,7 @@ Module Module1
 
     Public Sub MapScaleButtonChg()
 
-        Dim OffsetX As Integer
+        Dim OffsetY As Integer
         Dim MaxScale As Integer
         Dim NowScale As Integer
         Dim mapCenter As PointLL
@@ -990,8 +990,8 @@ Module Module1
 
         ' Each scale button is 40 px tall, matching AddscaleBut, so stepping back MapScale_Index *
         ' 40 from the bottom offset brings the highlighted button into view.
-        OffsetX = Form1.FlowLayoutPanel2.VerticalScroll.Maximum - Form1.SplitContainer5.Height
-        Form1.FlowLayoutPanel2.AutoScrollPosition = New Point(0, OffsetX - (MapScale_Index * 40))
+        OffsetY = Form1.FlowLayoutPanel2.VerticalScroll.Maximum - Form1.SplitContainer5.Height
+        Form1.FlowLayoutPanel2.AutoScrollPosition = New Point(0, OffsetY - (MapScale_Index * 40))
 
     End Sub
     Public Sub MapScaleButtonAdd()
@@ -1044,7 +1044,7 @@ Module Module1
     End Sub
     Public Function AddscaleBut(ByVal No As Integer, ByVal ScaleStr As String, ByVal Scale As Integer, _
                             ByVal MAX As Integer, ByVal MIN As Integer, _
-                            ByVal MinScale As Integer, ByVal NowScale As Integer) As Button
+                            ByVal MapMaxScale As Integer, ByVal NowScale As Integer) As Button
 
         Dim Citem As New Button
         Citem.Size = New Size(80, 40)
@@ -1097,27 +1097,27 @@ Module Module1
     End Sub
 
     Public Sub IPadress_Check(ByVal IP_Str As String)
-        Dim ip1 As Integer = 0
-        Dim ip2 As Integer = 0
+        Dim DotPos As Integer = 0
+        Dim PartLen As Integer = 0
         ' ReDim clears the bytes left over from the previous call.
         ReDim IPadress(3)
 
         If IP_Str = "" Then
         Else
-            ip2 = IP_Str.IndexOf(".")
-            ip1 = ip2
+            PartLen = IP_Str.IndexOf(".")
+            DotPos = PartLen
             ' Val reads leading digits only. A part above 255 overflows Byte and throws, and fewer
             ' than three dots makes Substring throw.
-            IPadress(0) = Val(IP_Str.Substring(0, ip2))
+            IPadress(0) = Val(IP_Str.Substring(0, PartLen))
 
-            ip2 = IP_Str.IndexOf(".", ip1 + 1) - ip1 - 1
-            IPadress(1) = Val(IP_Str.Substring(ip1 + 1, ip2))
-            ip1 = IP_Str.IndexOf(".", ip1 + 1)
-            ip2 = IP_Str.IndexOf(".", ip1 + 1) - ip1 - 1
-            IPadress(2) = Val(IP_Str.Substring(ip1 + 1, ip2))
+            PartLen = IP_Str.IndexOf(".", DotPos + 1) - DotPos - 1
+            IPadress(1) = Val(IP_Str.Substring(DotPos + 1, PartLen))
+            DotPos = IP_Str.IndexOf(".", DotPos + 1)
+            PartLen = IP_Str.IndexOf(".", DotPos + 1) - DotPos - 1
+            IPadress(2) = Val(IP_Str.Substring(DotPos + 1, PartLen))
 
-            ip1 = IP_Str.IndexOf(".", ip1 + 1)
-            IPadress(3) = Val(IP_Str.Substring(ip1 + 1))
+            DotPos = IP_Str.IndexOf(".", DotPos + 1)
+            IPadress(3) = Val(IP_Str.Substring(DotPos + 1))
         End If
 
     End Sub

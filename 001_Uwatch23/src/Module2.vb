@@ -32,7 +32,7 @@ Module Module2
                         NewRad.Checked = True
                     End If
                     ' イベントを追加
-                    AddHandler NewRad.CheckedChanged, AddressOf MapIDrad_Change
+                    AddHandler NewRad.CheckedChanged, AddressOf MapStyleRad_Change
                     '追加
                     Form1.FlowLayoutPanel3.Controls.Add(NewRad)
                 Next
@@ -45,7 +45,7 @@ Module Module2
     ''' CheckedChanged fires for the button being unchecked as well as the one being checked, and
     ''' rb.Checked is not tested, so this runs for both.
     ''' </summary>
-    Public Sub MapIDrad_Change(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub MapStyleRad_Change(ByVal sender As Object, ByVal e As EventArgs)
 
         Dim rb As RadioButton = CType(sender, RadioButton)
 
@@ -573,7 +573,7 @@ Module Module2
     ''' Builds one map text object per History entry, coloured by state and iconed by course, and
     ''' hands the list to MpgMap1. Any exception is swallowed, and then nothing is set on the map.
     ''' </summary>
-    Public Sub Hist_Disp(ByVal Name As String, ByVal Car_No As String)
+    Public Sub Hist_Disp(ByVal ID_Kind As String, ByVal Top_Index As String)
         Try
             Dim Custom_List As New ArrayList
             For Index = 0 To History.Length - 1
@@ -654,9 +654,9 @@ Module Module2
                         txt1.Offset = New Point(20 + CInt(sz.Width / 2), 0)
                 End Select
 
-                ' The ID is "Name,Car_No,Index". Splitting on "," puts the index at IDs(2) only
-                ' while Name and Car_No contain no comma.
-                txt1.ID = Name & "," & History(Index).Car_No & "," & Index.ToString
+                ' The ID is "ID_Kind,Car_No,Index". Splitting on "," puts the index at IDs(2) only
+                ' while ID_Kind and Car_No contain no comma.
+                txt1.ID = ID_Kind & "," & History(Index).Car_No & "," & Index.ToString
                 txt1.IconZoom = MpgCustom.MpgCustomEnum.IconZoomLevelEnum.Zoom
                 txt1.OriginStyle = MpgCustom.MpgCustomEnum.OriginStyleEnum.Align_Normal
 
@@ -665,14 +665,14 @@ Module Module2
             'アイコンの順番を反転して表示
             Custom_List.Reverse()
             '
-            If Car_No <> "" Then
-                ' The first object whose IDs(2) equals Car_No is moved to the end of the list. The
+            If Top_Index <> "" Then
+                ' The first object whose IDs(2) equals Top_Index is moved to the end of the list. The
                 ' loop exits right after RemoveAt and Add, since indexes shift once the list
                 ' changes.
                 For Index = 0 To Custom_List.Count - 1
                     Dim txt As MpgCustom.TextObject = CType(Custom_List(Index), MpgCustom.TextObject)
                     Dim IDs() As String = txt.ID.Split(",")
-                    If IDs(2) = Car_No Then
+                    If IDs(2) = Top_Index Then
                         Custom_List.RemoveAt(Index)
                         Custom_List.Add(txt)
                         Exit For

@@ -99,8 +99,8 @@ namespace Mamt
 			//結果ファイルは存在しているか
 			if (File.Exists(m_resultFile) == true)
 			{
-				int listCount = 0;
-				int listAbort = 0;
+				int successFlag = 0;
+				int abortFlag = 0;
 				try
 				{
 					using (System.IO.StreamReader r = new System.IO.StreamReader(m_resultFile, Encoding.GetEncoding(932)))
@@ -113,10 +113,10 @@ namespace Mamt
 							switch (count)
 							{
 								case 1:
-									listCount = System.Convert.ToInt32(str);
+									successFlag = System.Convert.ToInt32(str);
 									break;
 								case 2:
-									listAbort = System.Convert.ToInt32(str);
+									abortFlag = System.Convert.ToInt32(str);
 									break;
 								default:
 									break;
@@ -124,7 +124,7 @@ namespace Mamt
 							if (3 <= count) { break; }
 						}
 						//成否フラグ
-						results.Abort = (listAbort == 1);
+						results.Abort = (abortFlag == 1);
 					}
 				}
 				catch (Exception ex)
@@ -132,7 +132,7 @@ namespace Mamt
 					throw new Mamt.FindException.FindAddressException("処理結果の読み込みができません。");
 				}
 				//正常終了の場合
-				if (listCount == 1)
+				if (successFlag == 1)
 				{
 					try
 					{
@@ -238,8 +238,8 @@ namespace Mamt
 			//結果ファイルは存在しているか
 			if (File.Exists(m_resultFile) == true)
 			{
-				int listCount = 0;
-				int listAbort = 0;
+				int successFlag = 0;
+				int abortFlag = 0;
 				try
 				{
 					using (System.IO.StreamReader r = new System.IO.StreamReader(m_resultFile, Encoding.GetEncoding(932)))
@@ -252,10 +252,10 @@ namespace Mamt
 							switch (count)
 							{
 								case 1:
-									listCount = System.Convert.ToInt32(str);
+									successFlag = System.Convert.ToInt32(str);
 									break;
 								case 2:
-									listAbort = System.Convert.ToInt32(str);
+									abortFlag = System.Convert.ToInt32(str);
 									break;
 								default:
 									break;
@@ -263,7 +263,7 @@ namespace Mamt
 							if (3 <= count) { break; }
 						}
 						//成否フラグ
-						results.Abort = (listAbort == 1);
+						results.Abort = (abortFlag == 1);
 					}
 				}
 				catch (Exception ex)
@@ -271,7 +271,7 @@ namespace Mamt
 					throw new Mamt.FindException.FindAddressException("処理結果の読み込みができません。");
 				}
 				//正常終了の場合
-				if (listCount == 1)
+				if (successFlag == 1)
 				{
 					try
 					{
@@ -385,7 +385,7 @@ namespace Mamt
 			//結果ファイルは存在しているか
 			if (File.Exists(m_resultFile) == true)
 			{
-				int listCount = 0;
+				int successFlag = 0;
 				try
 				{
 					using (System.IO.StreamReader r = new System.IO.StreamReader(m_resultFile, Encoding.GetEncoding(932)))
@@ -398,7 +398,7 @@ namespace Mamt
 							switch (count)
 							{
 								case 1:
-									listCount = System.Convert.ToInt32(str);
+									successFlag = System.Convert.ToInt32(str);
 									break;
 								case 2:
 									System.Convert.ToInt32(str);
@@ -415,7 +415,7 @@ namespace Mamt
 					throw new Mamt.FindException.FindAddressException("処理結果の読み込みができません。");
 				}
 				//正常終了の場合
-				if (listCount == 1)
+				if (successFlag == 1)
 				{
 					try
 					{
@@ -525,7 +525,7 @@ namespace Mamt
 			//結果ファイルは存在しているか
 			if (File.Exists(m_resultFile) == true)
 			{
-				int listCount = 0;
+				int successFlag = 0;
 				try
 				{
 					using (System.IO.StreamReader r = new System.IO.StreamReader(m_resultFile, Encoding.GetEncoding(932)))
@@ -538,7 +538,7 @@ namespace Mamt
 							switch (count)
 							{
 								case 1:
-									listCount = System.Convert.ToInt32(str);
+									successFlag = System.Convert.ToInt32(str);
 									break;
 								case 2:
 									System.Convert.ToInt32(str);
@@ -555,7 +555,7 @@ namespace Mamt
 					throw new Mamt.FindException.FindAddressException("処理結果の読み込みができません。");
 				}
 				//正常終了の場合
-				if (listCount == 1)
+				if (successFlag == 1)
 				{
 					try
 					{
@@ -672,7 +672,7 @@ namespace Mamt
 			//結果ファイルは存在しているか
 			if (File.Exists(m_resultFile) == true)
 			{
-				int listCount = 0;
+				int successFlag = 0;
 				try
 				{
 					using (System.IO.StreamReader r = new System.IO.StreamReader(m_resultFile, Encoding.GetEncoding(932)))
@@ -685,7 +685,7 @@ namespace Mamt
 							switch (count)
 							{
 								case 1:
-									listCount = System.Convert.ToInt32(str);
+									successFlag = System.Convert.ToInt32(str);
 									break;
 								case 2:
 									System.Convert.ToInt32(str);
@@ -702,7 +702,7 @@ namespace Mamt
 					throw new Mamt.FindException.FindAddressException("処理結果の読み込みができません。");
 				}
 				//正常終了の場合
-				if (listCount == 1)
+				if (successFlag == 1)
 				{
 					try
 					{
