@@ -479,12 +479,12 @@ Partial Public Class Form1
             ' over them.
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
             '行番号を描画
-            Dim rowIdx As Rectangle = e.CellBounds
+            Dim rowRect As Rectangle = e.CellBounds
             ' Shrinking by 2 px on each side keeps the number off the header border.
-            rowIdx.Inflate(-2, -2)
+            rowRect.Inflate(-2, -2)
 
             'TextRenderer.DrawTextを使用すると、美しく描画できる
-            TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), e.CellStyle.Font, rowIdx, e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(), e.CellStyle.Font, rowRect, e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
             e.Handled = True
         End If
 

@@ -319,9 +319,9 @@ Partial Public Class Form1
                 ' is stripped and split into "123" and "45".
                 If Flg_Chk Then
                     Dim Chars() As Char = {"("c, ")"c}
-                    Dim Y As String = ListView1.Items(Listview1_SelectIndex(i)).Text
-                    Y = Chars.Aggregate(Y, Function(X As String, Z As Char) X.Replace(Z, ""))
-                    Dim Serials() As String = Y.Split({"-"c})
+                    Dim SerialText As String = ListView1.Items(Listview1_SelectIndex(i)).Text
+                    SerialText = Chars.Aggregate(SerialText, Function(S As String, C As Char) S.Replace(C, ""))
+                    Dim Serials() As String = SerialText.Split({"-"c})
                     Form2.Send_GPSrequestCMD(Serials(0), Serials(1), False)
                 End If
             End If

@@ -407,11 +407,11 @@ Partial Public Class Form1
 
 
         MpgMap1.MapScale = My.Settings.Home_Scale
-        Dim pos As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
+        Dim trans As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
         Dim center As PointLL = New PointLL(My.Settings.Home_Lon, My.Settings.Home_Lat)
         ' The stored home values are converted with ToTky before centering, so the map gets the
         ' same datum as the vehicle positions.
-        center = pos.ToTky(center)
+        center = trans.ToTky(center)
         MpgMap1.MapCenter = New PointLL(center.X, center.Y)
 
         MpgMap1.RePaint()
@@ -583,9 +583,9 @@ Partial Public Class Form1
 
                     If car.GPS_OK Then
                         If car.Car_No = tmp Then
-                            Dim pos As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
+                            Dim trans As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
                             Dim center As PointLL = New PointLL(CInt(car.AS_Longitude), CInt(car.AS_Latitude))
-                            center = pos.ToTky(center)
+                            center = trans.ToTky(center)
 
                             MpgMap1.MapCenter = New PointLL(center.X, center.Y)
 
@@ -601,9 +601,9 @@ Partial Public Class Form1
                             Exit For
                         ElseIf "(" & car.Serial_Number1 & "-" & car.Serial_Number2 & ")" = tmp Then
 
-                            Dim pos As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
+                            Dim trans As MpgTransform.Tky2Jgd = MpgTransform.Tky2Jgd.GetInstance("latest")
                             Dim center As PointLL = New PointLL(CInt(car.AS_Longitude), CInt(car.AS_Latitude))
-                            center = pos.ToTky(center)
+                            center = trans.ToTky(center)
 
                             MpgMap1.MapCenter = New PointLL(center.X, center.Y)
 
