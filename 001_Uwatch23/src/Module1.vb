@@ -1044,7 +1044,7 @@ Module Module1
     End Sub
     Public Function AddscaleBut(ByVal No As Integer, ByVal ScaleStr As String, ByVal Scale As Integer, _
                             ByVal MAX As Integer, ByVal MIN As Integer, _
-                            ByVal MapMaxScale As Integer, ByVal NowScale As Integer) As Button
+                            ByVal MaxScale As Integer, ByVal NowScale As Integer) As Button
 
         Dim Citem As New Button
         Citem.Size = New Size(80, 40)
@@ -1053,8 +1053,6 @@ Module Module1
         Citem.Text = ScaleStr
         Citem.Name = "MapLayer_But"
         Citem.Tag = Scale.ToString & "," & MAX.ToString & "," & MIN.ToString
-        Dim MaxScale = Form1.MpgMap1.GetMaxScale(Form1.MpgMap1.GetMapCenter())
-
         ' The current scale picks the highlighted button. MapScale_Index here is the 1-based
         ' button number, whereas MapScaleButtonChg stores a 0-based position.
         If MAX >= NowScale And NowScale >= MIN Then
